@@ -59,7 +59,7 @@ Public Class Form1
     ''' <summary>
     ''' Runs on every repaint, rewriting the same constant table each time.
     ''' </summary>
-    Private Sub Form1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub Form1_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint, PictureBox1.Paint
         penx(1) = 255
         peny(1) = 0
         penz(1) = 0
@@ -91,5 +91,50 @@ Public Class Form1
     Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles PictureBox1.Click
         ' The designer sets a 10 ms interval; enabling an already running timer changes nothing.
         Timer1.Enabled = True
+    End Sub
+    ''' <summary>
+    ''' One step of the picture, drawn into bmp1: a channel or coordinate that would leave its range
+    ''' turns back.
+    ''' </summary>
+    Private Sub timer1_tick(sender As Object, e As EventArgs)
+        If clr1 + dclr1 < 0 OrElse clr1 + dclr1 > 255 Then dclr1 = -dclr1
+        If clr2 + dclr2 < 0 OrElse clr2 + dclr2 > 255 Then dclr2 = -dclr2
+        If clr3 + dclr3 < 0 OrElse clr3 + dclr3 > 255 Then dclr3 = -dclr3
+        clr1 += dclr1
+        clr2 += dclr2
+        clr3 += dclr3
+        If kx + dkx < 0 OrElse kx + dkx > mx Then dkx = -dkx
+        If ky + dky < 0 OrElse ky + dky > my Then dky = -dky
+        If wx + ddx < 0 OrElse wx + ddx > mx Then ddx = -ddx
+        If wy + ddy < 0 OrElse wy + ddy > my Then ddy = -ddy
+        kx += dkx
+        ky += dky
+        wx += ddx
+        wy += ddy
+        g1.DrawLine(pen1, lkx, lky, lwx, lwy)
+        lkx = kx
+        lky = ky
+        lwx = wx
+        lwy = wy
+        Using kwpen As New Pen(Color.FromArgb(clr1, clr2, clr3))
+            g1.DrawLine(kwpen, lkx, lky, lwx, lwy)
+        End Using
+        If px + dpx < Llimit OrElse px + dpx > Rlimit Then dpx = -dpx
+        If py + dpy < 0 OrElse py + dpy > my Then dpy = -dpy
+        px += dpx
+        py += dpy
+        ang += dang
+        p2x = px + r * Math.Cos(ang)
+        p2y = py + r * Math.Sin(ang)
+        ' lp2x is 0 only before the first step: P2 never comes near x 0.
+        If lp2x <> 0 Then
+            Using p2pen As New Pen(Color.FromArgb(penx(i), peny(i), penz(i)))
+                g1.DrawLine(p2pen, lp2x, lp2y, p2x, p2y)
+            End Using
+        End If
+        lp2x = p2x
+        lp2y = p2y
+        i = i Mod 9 + 1
+        PictureBox1.Image = bmp1
     End Sub
 End Class
