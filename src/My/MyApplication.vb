@@ -1,0 +1,17 @@
+Namespace My
+
+    Partial Friend Class MyApplication
+
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.SaveMySettingsOnExit = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.WindowsApplication69.Form1
+            ' The first read of My.Settings hooks AutoSaveSettings to Shutdown, which saves them on exit.
+            My.Settings.Reload()
+        End Sub
+    End Class
+End Namespace
