@@ -1,5 +1,3 @@
-Imports Microsoft.VisualBasic.ApplicationServices
-
 ''' <summary>
 ''' The start and the drawing; one class, so that xunit runs these Windows Forms tests one at a time.
 ''' </summary>
