@@ -10,8 +10,6 @@ Namespace My
 
         Protected Overrides Sub OnCreateMainForm()
             Me.MainForm = Global.WindowsApplication69.Form1
-            ' The first read of My.Settings hooks AutoSaveSettings to Shutdown, which saves them on exit.
-            My.Settings.Reload()
         End Sub
     End Class
 End Namespace
